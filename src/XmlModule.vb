@@ -1,0 +1,65 @@
+Option Explicit On
+Option Strict On
+
+Imports System.IO
+Imports System.Xml.Serialization
+
+Module XmlModule
+    ''' <summary>
+    ''' Nothing compares equal to "" in Visual Basic, so both an empty and a Nothing path return
+    ''' Nothing without reading a file.
+    ''' </summary>
+    Public Function getFormat(filepath As String) As XmlFormat
+        If filepath = "" Then
+            Return Nothing
+        End If
+        Try
+            Dim serializer As XmlSerializer
+            serializer = New XmlSerializer(GetType(XmlFormat))
+            Dim sr As StreamReader = New StreamReader(filepath)
+            Dim obj As Object = serializer.Deserialize(sr)
+            Dim cfg As XmlFormat = New XmlFormat
+            sr.Close()
+            Return DirectCast(obj, XmlFormat)
+        Catch ex As InvalidOperationException
+            Throw New SystemException("ERR_XMLSYNTAXERROR", ex)
+        End Try
+    End Function
+
+    Public Function getConfig(filepath As String) As XmlConfig
+        If filepath = "" Then
+            Return Nothing
+        End If
+        Try
+            Dim serializer As XmlSerializer
+            serializer = New XmlSerializer(GetType(XmlConfig))
+            Dim sr As StreamReader = New StreamReader(filepath)
+            Dim obj As Object = serializer.Deserialize(sr)
+            Dim cfg As XmlConfig = New XmlConfig
+            sr.Close()
+            Return DirectCast(obj, XmlConfig)
+        Catch ex As InvalidOperationException
+            ' Unlike getFormat, this also writes the parser message to the console before
+            ' rethrowing.
+            Console.WriteLine(ex.Message)
+            Throw New SystemException("ERR_XMLSYNTAXERROR", ex)
+        End Try
+    End Function
+    Public Function getAutoformat(filepath As String) As XmlFormatAssessment
+        If filepath = "" Then
+            Return Nothing
+        End If
+        Try
+            Dim serializer As XmlSerializer
+            serializer = New XmlSerializer(GetType(XmlFormatAssessment))
+            Dim sr As StreamReader = New StreamReader(filepath)
+            Dim obj As Object = serializer.Deserialize(sr)
+            Dim cfg As XmlFormatAssessment = New XmlFormatAssessment
+            sr.Close()
+            Return DirectCast(obj, XmlFormatAssessment)
+        Catch ex As InvalidOperationException
+            Console.WriteLine(ex.Message)
+            Throw New SystemException("ERR_XMLSYNTAXERROR", ex)
+        End Try
+    End Function
+End Module
