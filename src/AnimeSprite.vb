@@ -187,7 +187,7 @@ Public Class AnimeSprite
   End Sub
 
   Private Sub generateWindow()
-    Dim image = New MagickImage(Me.SourceImage)
+    Dim image = Me.SourceImage.ToMagickImage
     Dim bfore As Bitmap = New Bitmap(Me.Width, Me.Height)
 
     Dim g As Graphics = Graphics.FromImage(bfore)
@@ -247,7 +247,7 @@ Public Class AnimeSprite
             New Rectangle(Me.Window.CornerWidth + Me.Window.EdgeWidth, Me.Window.CornerHeight + Me.Window.EdgeHeight, Me.Window.CornerWidth, Me.Window.CornerHeight), _
             GraphicsUnit.Pixel)
 
-    Dim sprite_image As MagickImage = New MagickImage(bfore)
+    Dim sprite_image As MagickImage = bfore.ToMagickImage
     g.Dispose()
     Me.MagickImages.Add(sprite_image)
   End Sub
@@ -265,7 +265,7 @@ Public Class AnimeSprite
     Me.MaxCount = Utilities.getMaximunCount(Me.Frames)
 
     ' Sprites are cut at the untrimmed frame size, and the trim is passed in separately.
-    Dim sprites(,) As Bitmap = ImageLogic.getSprites(New MagickImage((Me.SourceImage)), Me.OriginalFrameWidth, Me.OriginalFrameHeight, Me.Trim)
+    Dim sprites(,) As Bitmap = ImageLogic.getSprites(Me.SourceImage.ToMagickImage, Me.OriginalFrameWidth, Me.OriginalFrameHeight, Me.Trim)
 
     For i = 0 To Me.MaxCount - 1
       Me.MagickImages.Add(ImageLogic.MergeSprites(sprites, Me, i))

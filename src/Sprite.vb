@@ -122,7 +122,7 @@ Imports System.IO
         For Each img As MagickImage In anime.MagickImages
             ' Frames are resized in place from the unscaled size, so display, GIF and strip
             ' exports all use the scaled size, e.g. 32x48 frames at scale 3 become 96x144.
-            img.Scale(anime.Width * scale, anime.Height * scale)
+            img.Scale(CUInt(anime.Width * scale), CUInt(anime.Height * scale))
         Next
         Me.Width = anime.Width * scale
         Me.Height = anime.Height * scale
@@ -479,7 +479,7 @@ Imports System.IO
 
         Dim outputpath As String = Path.Combine(saveTo, anime.Filename & ".png")
 
-        Dim bitmaps(,) As System.Drawing.Bitmap = ImageLogic.getSprites(New MagickImage(anime.SourceImage), anime.OriginalFrameWidth, anime.OriginalFrameHeight, anime.Trim)
+        Dim bitmaps(,) As System.Drawing.Bitmap = ImageLogic.getSprites(anime.SourceImage.ToMagickImage, anime.OriginalFrameWidth, anime.OriginalFrameHeight, anime.Trim)
         ' The sheet is SplitX by SplitY cells, e.g. a 4x2 split of 32x32 frames gives 128x64.
         Dim bitmapall As New Bitmap(anime.FrameWidth * anime.Format.Settings.SplitX, anime.FrameHeight * anime.Format.Settings.SplitY)
         Dim g As Graphics = Graphics.FromImage(bitmapall)
@@ -491,7 +491,7 @@ Imports System.IO
             Next
         Next
         g.Dispose()
-        Dim allBitmap As MagickImage = New MagickImage(bitmapall)
+        Dim allBitmap As MagickImage = bitmapall.ToMagickImage
         bitmapall.Dispose()
         allBitmap.Write(outputpath)
 
