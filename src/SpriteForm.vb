@@ -107,6 +107,22 @@ Public Class SpriteForm
         form.Dispose()
         ShowSettings = form.ResultSprite
     End Function
+    ''' <summary>
+    ''' Fills the tree with the フォーマット folder: a node per subfolder (image 1) and per XML file
+    ''' (image 0), whose Name is the file's path written as the autoformat path writes it.
+    ''' </summary>
+    Shared Sub SearchFiles(tree As TreeView)
+        tree.Nodes.Clear()
+        addFormats(tree.Nodes.Add("", "フォーマット", 1, 1), Directory.GetCurrentDirectory() + "\フォーマット\")
+    End Sub
+    Private Shared Sub addFormats(node As TreeNode, folder As String)
+        For Each subfolder In New DirectoryInfo(folder).GetDirectories().OrderBy(Function(d) d.Name)
+            addFormats(node.Nodes.Add("", subfolder.Name, 1, 1), folder + subfolder.Name + "\")
+        Next
+        For Each file In New DirectoryInfo(folder).GetFiles("*.xml").OrderBy(Function(f) f.Name)
+            node.Nodes.Add(folder + file.Name, file.Name, 0, 0)
+        Next
+    End Sub
     Dim ResultSprite As AnimeSprite = Nothing
     Private sprite As AnimeSprite
     Private picPreview As PictureBox
@@ -226,7 +242,7 @@ Public Class SpriteForm
         ' Works on a clone so the source frame keeps its size. Example: a 32x48 frame at scale 3
         ' shows as 96x144.
         Dim m_Base = CType(sprite.MagickImages(0).Clone, ImageMagick.MagickImage)
-        m_Base.Scale((sprite.MagickImages(0).Width) * sprite.Scale, (sprite.MagickImages(0).Height) * sprite.Scale)
+        m_Base.Scale((sprite.MagickImages(0).Width) * CUInt(sprite.Scale), (sprite.MagickImages(0).Height) * CUInt(sprite.Scale))
         picPreview.Image = m_Base.ToBitmap()
         picPreview.Location = getCenter(picPreview.Image, previewPanel)
         previewTimer.Enabled = True
@@ -324,7 +340,7 @@ Public Class SpriteForm
             End If
 
             Dim m_Base = CType(sprite.MagickImages(Count).Clone, ImageMagick.MagickImage)
-            m_Base.Scale((sprite.MagickImages(Count).Width) * sprite.Scale, (sprite.MagickImages(Count).Height) * sprite.Scale)
+            m_Base.Scale((sprite.MagickImages(Count).Width) * CUInt(sprite.Scale), (sprite.MagickImages(Count).Height) * CUInt(sprite.Scale))
             picPreview.Image = m_Base.ToBitmap()
 
             picPreview.Location = getCenter(picPreview.Image, previewPanel)
