@@ -258,9 +258,9 @@ Public Class AnimeSprite
     Next
 
     Dim corner As Point = Utilities.getMaximunPoint(Me.Frames)
-    ' For example, cell 48, frame 44 and right-most column 2 give 48 * 3 + (44 - 48) * 2 = 136.
-    ' Height adds the difference only once, so 4 rows give 48 * 4 - 4 = 188.
-    Me.Width = Me.cell.X * (corner.X + 1) + (Me.FrameWidth - Me.cell.X) * 2
+    ' The last frame ends one frame past its cell, so cell 48, frame 44 and right-most column 2
+    ' give 48 * 3 + 44 - 48 = 140, and 4 rows give 48 * 4 - 4 = 188.
+    Me.Width = Me.cell.X * (corner.X + 1) + Me.FrameWidth - Me.cell.X
     Me.Height = Me.cell.Y * (corner.Y + 1) + Me.FrameHeight - Me.cell.Y
     Me.MaxCount = Utilities.getMaximunCount(Me.Frames)
 
