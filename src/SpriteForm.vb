@@ -52,6 +52,9 @@ Public Class SpriteForm
         form.pnlXmlInfo.AutoScroll = True
         form.TreeView.ImageList = form.TreeImageList
         SearchFiles(form.TreeView)
+        ' Mono raises AfterSelect as soon as SelectedNode is set below, and AfterSelect draws into
+        ' picPreview.
+        form.picPreview = New PictureBox()
         Dim isVisibleLayerCheck As Boolean = False
         If form.isInitializing Then
             form.btnTrim.Enabled = False
@@ -87,7 +90,6 @@ Public Class SpriteForm
         form.changeTrim(New TrimSetting())
         form.changeScale(form.scaleBar.Value)
         form.changeSpeed(form.speedBar.Value)
-        form.picPreview = New PictureBox()
         form.picPreview.Name = "picPreview"
         form.picPreview.SizeMode = PictureBoxSizeMode.AutoSize
 
