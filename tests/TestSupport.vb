@@ -100,7 +100,8 @@ End Module
 ''' <summary>
 ''' Answers the modal windows that open while a test runs: message boxes are recorded and answered
 ''' with Answer; another window goes to the handler, or is recorded and closed when there is none.
-''' A failure inside the handler closes the window and is thrown again at Dispose.
+''' A failure inside the handler closes the window and is thrown again at Dispose. Message boxes
+''' have a timer of their own, since one can open while the handler runs.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
@@ -110,21 +111,29 @@ Public Class Dialogs
     Private ReadOnly handler As Action(Of Form)
     Private ReadOnly seen As New HashSet(Of Form)
     Private failure As Exception
-    Private WithEvents timer As New Timer With {.Interval = 50}
+    Private WithEvents boxes As New Timer With {.Interval = 50}
+    Private WithEvents windows As New Timer With {.Interval = 50}
 
     Public Sub New(Optional handler As Action(Of Form) = Nothing)
         Me.handler = handler
-        timer.Start()
+        boxes.Start()
+        windows.Start()
     End Sub
 
-    Private Sub answerOpenWindows() Handles timer.Tick
-        For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If Not window.Modal OrElse Not seen.Add(window) Then Continue For
-            If window.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(CStr(window.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window)))
-                window.DialogResult = Answer
-                Continue For
-            End If
+    Private Function opening(messageBoxes As Boolean) As List(Of Form)
+        Return Application.OpenForms.Cast(Of Form)().Where(
+            Function(window) window.Modal AndAlso (window.GetType().Name = "MessageBoxForm") = messageBoxes AndAlso seen.Add(window)).ToList()
+    End Function
+
+    Private Sub answerMessageBoxes() Handles boxes.Tick
+        For Each box As Form In opening(True)
+            Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+            box.DialogResult = Answer
+        Next
+    End Sub
+
+    Private Sub handleWindows() Handles windows.Tick
+        For Each window As Form In opening(False)
             Opened.Add(window.Name)
             Try
                 If handler Is Nothing Then window.Close() Else handler(window)
@@ -136,7 +145,8 @@ Public Class Dialogs
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        timer.Dispose()
+        boxes.Dispose()
+        windows.Dispose()
         If failure IsNot Nothing Then Throw New Exception("in " & Opened.Last() & ": " & failure.Message, failure)
     End Sub
 End Class

@@ -1,0 +1,87 @@
+Public Class DropTests
+    Inherits ProgramTest
+
+    Private Shared Function centre(sprite As Sprite) As Point
+        Return New Point(sprite.Left + sprite.Width \ 2, sprite.Top + sprite.Height \ 2)
+    End Function
+
+    <Fact>
+    Public Sub ImageThatARuleNamesPlaysWhereItWasDroppedWithoutDialog()
+        Dim sprite As Sprite
+        Using dialogs As New Dialogs()
+            sprite = drop(form, sheet("walk_drop.png", 3, 4, 32), New Point(150, 120))
+            Assert.Empty(dialogs.Opened)
+        End Using
+
+        ' Two by two frames of 32 at the format's scale 2.
+        Assert.Equal(New Size(128, 128), sprite.Size)
+        Assert.Equal(New Point(150, 120), centre(sprite))
+        ' The 下 frame walks row 1: 0, 1, 2, 1.
+        Dim seen As New HashSet(Of Color)
+        For tick As Integer = 1 To 12
+            sprite.countAndDraw()
+            seen.Add(sprite.output.GetPixel(32, 32))
+        Next
+        Assert.Equal({cellColor(0, 0), cellColor(1, 0), cellColor(2, 0)}, seen.OrderBy(Function(c) c.R))
+    End Sub
+
+    <Fact>
+    Public Sub OtherImageOpensTheDialogAndOkAddsThePickedFormat()
+        Using dialogs As New Dialogs(
+            Sub(window)
+                Dim dialog As SpriteForm = window
+                Dim root As TreeNode = dialog.TreeView.Nodes(0)
+                Assert.Equal("フォーマット", root.Text)
+                Assert.True(root.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "キャラクター").IsExpanded)
+                Assert.Contains(root.Nodes.Cast(Of TreeNode)(), Function(n) n.Text = "ウィンドウ.xml")
+                Assert.False(dialog.btnOk.Enabled)
+
+                dialog.TreeView.SelectedNode = root.Nodes.Find(walkFormat, True).Single()
+                Assert.Equal("歩行グラフィック", dialog.lblFormatTitle.Text)
+                Assert.StartsWith("横3マス×縦4マスの歩行グラフィックです。" & vbLf & "下・左・右・上", dialog.lblFortmatComment.Text)
+                Assert.Equal(New Size(128, 128), dialog.previewPanel.Controls("picPreview").Size)
+                dialog.btnOk.PerformClick()
+            End Sub)
+            drop(form, sheet("hero_ok.png", 3, 4, 32), New Point(100, 100))
+        End Using
+        Dim sprite As Sprite = form.layer.Controls.Cast(Of Sprite)().Single()
+        Assert.Equal(New Size(128, 128), sprite.Size)
+        Assert.Equal(New Point(100, 100), centre(sprite))
+    End Sub
+
+    <Fact>
+    Public Sub CancelledDialogAddsNothing()
+        Using dialogs As New Dialogs(
+            Sub(window)
+                Dim dialog As SpriteForm = window
+                dialog.TreeView.SelectedNode = dialog.TreeView.Nodes.Find(walkFormat, True).Single()
+                dialog.btnCancel.PerformClick()
+            End Sub)
+            drop(form, sheet("hero_cancel.png", 3, 4, 32), New Point(100, 100))
+        End Using
+        Assert.Empty(form.layer.Controls)
+    End Sub
+
+    <Fact>
+    Public Sub TrimThatLeavesNothingIsRefusedAndAnotherIsApplied()
+        Dim messages As List(Of String)
+        Using dialogs As New Dialogs(
+            Sub(window)
+                Dim dialog As SpriteForm = window
+                dialog.TreeView.SelectedNode = dialog.TreeView.Nodes.Find(walkFormat, True).Single()
+                dialog.numTrimLeft.Value = 16
+                dialog.numTrimRight.Value = 16
+                dialog.btnTrim.PerformClick()
+                dialog.numTrimLeft.Value = 2
+                dialog.numTrimRight.Value = 2
+                dialog.btnTrim.PerformClick()
+                dialog.btnOk.PerformClick()
+            End Sub)
+            messages = dialogs.Messages
+            drop(form, sheet("hero_trim.png", 3, 4, 32), New Point(100, 100))
+        End Using
+        Assert.StartsWith("トリミング後の画像が虚無になります。", messages.Single())
+        ' Frames of 32 - 2 - 2, two side by side, at scale 2.
+        Assert.Equal(New Size(112, 128), form.layer.Controls(0).Size)
+    End Sub
+End Class
