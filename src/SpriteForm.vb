@@ -118,10 +118,11 @@ Public Class SpriteForm
         addFormats(tree.Nodes.Add("", "フォーマット", 1, 1), Directory.GetCurrentDirectory() + "\フォーマット\")
     End Sub
     Private Shared Sub addFormats(node As TreeNode, folder As String)
-        For Each subfolder In New DirectoryInfo(folder).GetDirectories().OrderBy(Function(d) d.Name)
+        Dim info As New DirectoryInfo(folder)
+        For Each subfolder In info.GetDirectories().OrderBy(Function(d) d.Name)
             addFormats(node.Nodes.Add("", subfolder.Name, 1, 1), folder + subfolder.Name + "\")
         Next
-        For Each file In New DirectoryInfo(folder).GetFiles("*.xml").OrderBy(Function(f) f.Name)
+        For Each file In info.GetFiles("*.xml").OrderBy(Function(f) f.Name)
             node.Nodes.Add(folder + file.Name, file.Name, 0, 0)
         Next
     End Sub

@@ -34,13 +34,7 @@ Public Class FormatTests
     <Fact>
     Public Sub TrimCutsEachCellAndCellSpacesTheFrames()
         Dim anime As New AnimeSprite(sheet("walk_border.png", 3, 4, 32, border:=2))
-        anime.attendFormat(format("trim_cell.xml",
-            "<XmlFormat><Name>t</Name><Comment>c</Comment><Settings><Type>sprite</Type>" &
-            "<Cell width=""40"" height=""40"" /><SplitX>3</SplitX><SplitY>4</SplitY><SplitMethod>分割</SplitMethod>" &
-            "<Trim side=""2"" top=""2"" bottom=""2"" /></Settings><Frames>" &
-            "<Frame name=""a"" x=""1"" y=""1""><FrameParts><FramePart x=""1"" y=""1"" direction=""横方向"" method=""往復"" steps=""1"" pattern=""3"" /></FrameParts></Frame>" &
-            "<Frame name=""b"" x=""2"" y=""2""><FrameParts><FramePart x=""1"" y=""4"" direction=""横方向"" method=""一周"" steps=""1"" pattern=""3"" /></FrameParts></Frame>" &
-            "</Frames></XmlFormat>"))
+        anime.attendFormat(trimmedFormat())
 
         Assert.Equal(28, anime.FrameWidth)
         ' Frames of 4 and 3 steps line up again after 12.

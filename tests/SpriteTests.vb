@@ -117,10 +117,7 @@ Public Class SpriteTests
     <Fact>
     Public Sub TrimmedOutputHoldsTheTrimmedCells()
         Dim anime As New AnimeSprite(sheet("border_out.png", 3, 4, 32, border:=2))
-        anime.attendFormat(format("trimmed.xml",
-            "<XmlFormat><Name>t</Name><Settings><Type>sprite</Type><SplitX>3</SplitX><SplitY>4</SplitY><SplitMethod>分割</SplitMethod>" &
-            "<Trim side=""2"" top=""2"" bottom=""2"" /></Settings><Frames><Frame name=""a"" x=""1"" y=""1""><FrameParts>" &
-            "<FramePart x=""1"" y=""1"" direction=""横方向"" method=""一周"" steps=""1"" pattern=""3"" /></FrameParts></Frame></Frames></XmlFormat>"))
+        anime.attendFormat(trimmedFormat())
         Dim sprite As New Sprite(anime)
         Using dialogs As New Dialogs(
             Sub(window)

@@ -76,7 +76,25 @@ Module TestSupport
         Return XmlModule.getFormat(file)
     End Function
 
-    Public ReadOnly walkFormat As String = Directory.GetCurrentDirectory() & "\フォーマット\キャラクター\歩行.xml"
+    ''' <summary>
+    ''' A format for 3 x 4 cells of 32 that trims 2 off every side and sets its frames a cell of 40
+    ''' apart: frame a walks row 1 (往復), frame b row 4 (一周).
+    ''' </summary>
+    Public Function trimmedFormat() As XmlFormat
+        Return format("trimmed.xml",
+            "<XmlFormat><Name>t</Name><Comment>c</Comment><Settings><Type>sprite</Type>" &
+            "<Cell width=""40"" height=""40"" /><SplitX>3</SplitX><SplitY>4</SplitY><SplitMethod>分割</SplitMethod>" &
+            "<Trim side=""2"" top=""2"" bottom=""2"" /></Settings><Frames>" &
+            "<Frame name=""a"" x=""1"" y=""1""><FrameParts><FramePart x=""1"" y=""1"" direction=""横方向"" method=""往復"" steps=""1"" pattern=""3"" /></FrameParts></Frame>" &
+            "<Frame name=""b"" x=""2"" y=""2""><FrameParts><FramePart x=""1"" y=""4"" direction=""横方向"" method=""一周"" steps=""1"" pattern=""3"" /></FrameParts></Frame>" &
+            "</Frames></XmlFormat>")
+    End Function
+
+    Public ReadOnly Property walkFormat As String
+        Get
+            Return Directory.GetCurrentDirectory() & "\フォーマット\キャラクター\歩行.xml"
+        End Get
+    End Property
 
     ''' <summary>
     ''' Drops the file on the main window's layer at a point of the layer, as the desktop does, and
