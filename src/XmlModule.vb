@@ -22,7 +22,7 @@ Module XmlModule
             sr.Close()
             Return DirectCast(obj, XmlFormat)
         Catch ex As InvalidOperationException
-            Throw New SystemException("ERR_XMLSYNTAXERROR", ex)
+            Throw New SystemException("ERR_XMLSYNTAXERROR", ex.Message)
         End Try
     End Function
 
@@ -42,7 +42,7 @@ Module XmlModule
             ' Unlike getFormat, this also writes the parser message to the console before
             ' rethrowing.
             Console.WriteLine(ex.Message)
-            Throw New SystemException("ERR_XMLSYNTAXERROR", ex)
+            Throw New SystemException("ERR_XMLSYNTAXERROR", ex.Message)
         End Try
     End Function
     Public Function getAutoformat(filepath As String) As XmlFormatAssessment
@@ -59,7 +59,7 @@ Module XmlModule
             Return DirectCast(obj, XmlFormatAssessment)
         Catch ex As InvalidOperationException
             Console.WriteLine(ex.Message)
-            Throw New SystemException("ERR_XMLSYNTAXERROR", ex)
+            Throw New SystemException("ERR_XMLSYNTAXERROR", ex.Message)
         End Try
     End Function
 End Module

@@ -1,3 +1,5 @@
+Imports System.IO
+
 Public Class DropTests
     Inherits ProgramTest
 
@@ -23,6 +25,32 @@ Public Class DropTests
             seen.Add(sprite.output.GetPixel(32, 32))
         Next
         Assert.Equal({cellColor(0, 0), cellColor(1, 0), cellColor(2, 0)}, seen.OrderBy(Function(c) c.R))
+    End Sub
+
+    <Fact>
+    Public Sub FirstAutoformatRuleThatMatchesNameExtensionAndFoldersWins()
+        Dim rules As String = Path.Combine(folder, "rules")
+        Directory.CreateDirectory(Path.Combine(rules, "sub"))
+        Dim rule = Function(folderPath As String, directory As String, name As String, extension As String, formatFile As String) _
+            "<Format><FolderPath>" & folderPath & "</FolderPath><Directory>" & directory & "</Directory><Name>" & name &
+            "</Name><Extension>" & extension & "</Extension><FormatFile>" & formatFile & "</FormatFile></Format>"
+        IO.File.WriteAllText(Path.Combine(rules, "autoformat.xml"), "<?xml version=""1.0"" encoding=""utf-8""?><XmlFormatAssessment><AutoFormat>" &
+            rule("", "", "^hero", "\.psd$", "psd.xml") & rule("", "", "^hero", "", "hero.xml") &
+            rule("", "sub$", "", "", "sub.xml") & rule("rules", "", "", "", "rules.xml") & "</AutoFormat></XmlFormatAssessment>")
+        Dim current As String = Directory.GetCurrentDirectory()
+        Dim found As AutoFormat
+        Try
+            Directory.SetCurrentDirectory(rules)
+            found = New AutoFormat()
+        Finally
+            Directory.SetCurrentDirectory(current)
+        End Try
+
+        Assert.Equal("psd.xml", found.find(Path.Combine(rules, "hero.psd")))
+        Assert.Equal("hero.xml", found.find(Path.Combine(rules, "sub", "hero.png")))
+        Assert.Equal("sub.xml", found.find(Path.Combine(rules, "sub", "villain.png")))
+        Assert.Equal("rules.xml", found.find(Path.Combine(rules, "villain.png")))
+        Assert.Equal("", found.find(Path.Combine(folder, "villain.png")))
     End Sub
 
     <Fact>

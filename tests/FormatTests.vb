@@ -68,6 +68,38 @@ Public Class FormatTests
         Assert.Equal(12, all.Count)
         Assert.Equal(New Point(0, 1), all(3))
         Assert.Equal(New Point(2, 3), all(11))
+        ' 縦方向 すべて walks every column, each from the top.
+        all = anime.getAllPoints(part(1, 1, "縦方向", "すべて", 0))
+        Assert.Equal(12, all.Count)
+        Assert.Equal(New Point(1, 0), all(4))
+        Assert.Equal(New Point(2, 3), all(11))
+    End Sub
+
+    <Fact>
+    Public Sub SplitMethodsTakeCountsOrPixelsAndTrimEachSide()
+        Dim image As String = sheet("split.png", 3, 4, 32)
+        Dim split = Function(name As String, method As String, x As Integer, y As Integer, trim As String)
+                        Dim anime As New AnimeSprite(image)
+                        ' A split that fails shows its message and throws.
+                        Using New Dialogs()
+                            anime.attendFormat(format(name, "<XmlFormat><Name>s</Name><Settings><Type>sprite</Type>" &
+                                "<SplitX>" & x & "</SplitX><SplitY>" & y & "</SplitY><SplitMethod>" & method & "</SplitMethod>" & trim &
+                                "</Settings><Frames><Frame name=""a"" x=""1"" y=""1""><FrameParts><FramePart x=""1"" y=""1"" direction=""横方向"" method=""一周"" steps=""1"" pattern=""1"" />" &
+                                "</FrameParts></Frame></Frames></XmlFormat>"))
+                        End Using
+                        Return anime
+                    End Function
+
+        ' 分割 counts columns and rows of the 96 x 128 sheet.
+        Dim counted As AnimeSprite = split("counted.xml", "分割", 3, 2, "")
+        Assert.Equal(New Size(32, 64), New Size(counted.OriginalFrameWidth, counted.OriginalFrameHeight))
+        ' ピクセル単位 takes sizes, and an axis left at 0 copies the other.
+        Dim pixels As AnimeSprite = split("pixels.xml", "ピクセル単位", 24, 0, "")
+        Assert.Equal(New Size(24, 24), New Size(pixels.OriginalFrameWidth, pixels.OriginalFrameHeight))
+        ' With no side, left and right trim apart; with no Cell, frames lie at their trimmed size.
+        Dim trimmed As AnimeSprite = split("sides.xml", "分割", 3, 4, "<Trim left=""1"" right=""3"" />")
+        Assert.Equal(New Point(28, 32), trimmed.cell)
+        Assert.Equal(New Size(28, 32), trimmed.MagickImages(0).ToBitmap().Size)
     End Sub
 
     <Fact>
@@ -117,5 +149,6 @@ Public Class FormatTests
         Assert.Contains("directionに「斜め」は指定できません", messages(2))
         Assert.StartsWith("画像を横幅0px, 縦幅0pxで分割することはできません。", messages(3))
         Assert.StartsWith("お手軽ウィンドウ生成サイズが横幅20px, 縦幅20pxですが", messages(4))
+        Assert.StartsWith("XMLドキュメントを解析できませんでした。", messages(5))
     End Sub
 End Class

@@ -164,6 +164,14 @@ Public Class SpriteTests
         Assert.False(form.animeTimer.Enabled)
         raise(below, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 30, 25, 0))
         Assert.Equal(New Point(56, 51), below.Location)
+        ' With Shift held the same move lands on the 16 px grid: 76, 66 rounds to 80, 64.
+        holdShift(True)
+        Try
+            raise(below, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 30, 25, 0))
+        Finally
+            holdShift(False)
+        End Try
+        Assert.Equal(New Point(80, 64), below.Location)
         Assert.Same(below, form.layer.Controls(0))
         Assert.NotNull(below.Image)
         raise(below, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 30, 25, 0))

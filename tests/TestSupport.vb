@@ -108,6 +108,16 @@ Module TestSupport
     End Function
 
     ''' <summary>
+    ''' Holds Shift down, or lets it go, in Mono's record of the keyboard, which Control.ModifierKeys
+    ''' reads; a window's key messages set it the same way.
+    ''' </summary>
+    Public Sub holdShift(down As Boolean)
+        Dim keyboard As Object = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim keys As Byte() = keyboard.GetType().GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(keyboard)
+        keys(Windows.Forms.Keys.ShiftKey) = If(down, &H80, 0)
+    End Sub
+
+    ''' <summary>
     ''' Raises a control's event through its protected On... method, as its window's messages do.
     ''' </summary>
     Public Sub raise(control As Control, method As String, args As EventArgs)
