@@ -68,12 +68,33 @@ Public Class DropTests
                 Assert.Equal("歩行グラフィック", dialog.lblFormatTitle.Text)
                 Assert.StartsWith("横3マス×縦4マスの歩行グラフィックです。" & vbLf & "下・左・右・上", dialog.lblFortmatComment.Text)
                 Assert.Equal(New Size(128, 128), dialog.previewPanel.Controls("picPreview").Size)
+                dialog.scaleBar.Value = 3
+                raise(dialog.scaleBar, "OnScroll", EventArgs.Empty)
+                dialog.speedBar.Value = 4
+                raise(dialog.speedBar, "OnScroll", EventArgs.Empty)
+                Assert.Equal("3倍", dialog.lblScale.Text)
+                ' The preview plays the 下 frame's walk, a step every 5 ticks at speed 4.
+                Dim preview As PictureBox = dialog.previewPanel.Controls("picPreview")
+                Dim shown As Bitmap = preview.Image
+                Dim steps As Integer = 0
+                Dim seen As New HashSet(Of Color)
+                For tick As Integer = 1 To 15
+                    raise(dialog.previewTimer, "OnTick", EventArgs.Empty)
+                    If preview.Image IsNot shown Then steps += 1
+                    shown = preview.Image
+                    seen.Add(shown.GetPixel(48, 48))
+                Next
+                Assert.Equal(3, steps)
+                Assert.True(seen.Count > 1)
                 dialog.btnOk.PerformClick()
             End Sub)
             drop(form, sheet("hero_ok.png", 3, 4, 32), New Point(100, 100))
         End Using
         Dim sprite As Sprite = form.layer.Controls.Cast(Of Sprite)().Single()
-        Assert.Equal(New Size(128, 128), sprite.Size)
+        Assert.Equal(New Size(192, 192), sprite.Size)
+        Dim speeds As ToolStripMenuItem = sprite.ContextMenuStrip.Items("動作速度")
+        Dim four As ToolStripMenuItem = speeds.DropDownItems("速度4")
+        Assert.True(four.Checked)
         Assert.Equal(New Point(100, 100), centre(sprite))
     End Sub
 
@@ -88,6 +109,31 @@ Public Class DropTests
             drop(form, sheet("hero_cancel.png", 3, 4, 32), New Point(100, 100))
         End Using
         Assert.Empty(form.layer.Controls)
+    End Sub
+
+    <Fact>
+    Public Sub FormatThatMakesNoImageIsRefusedInTheDialog()
+        ' Its frame walks to the fifth column of a sheet of three.
+        Dim outside As String = Path.Combine(Directory.GetCurrentDirectory(), "フォーマット", "outside.xml")
+        IO.File.WriteAllText(outside, "<XmlFormat><Name>o</Name><Comment>o</Comment><Settings><Type>sprite</Type><SplitX>3</SplitX><SplitY>4</SplitY>" &
+            "<SplitMethod>分割</SplitMethod></Settings><Frames><Frame name=""a"" x=""1"" y=""1""><FrameParts>" &
+            "<FramePart x=""5"" y=""1"" direction=""横方向"" method=""一周"" steps=""1"" pattern=""1"" /></FrameParts></Frame></Frames></XmlFormat>")
+        Dim messages As List(Of String)
+        Try
+            Using dialogs As New Dialogs(
+                Sub(window)
+                    Dim dialog As SpriteForm = window
+                    dialog.TreeView.SelectedNode = dialog.TreeView.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "outside.xml")
+                    Assert.False(dialog.btnOk.Enabled)
+                    dialog.btnCancel.PerformClick()
+                End Sub)
+                messages = dialogs.Messages
+                drop(form, sheet("hero_outside.png", 3, 4, 32), New Point(100, 100))
+            End Using
+        Finally
+            IO.File.Delete(outside)
+        End Try
+        Assert.StartsWith("このXMLのフォーマットで画像を生成できませんでした。", messages.Single())
     End Sub
 
     <Fact>

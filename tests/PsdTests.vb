@@ -45,17 +45,25 @@ Public Class PsdTests
     End Sub
 
     <Fact>
-    Public Sub DialogOffersThePreviewLayerForAPsdOnly()
+    Public Sub DialogOffersThePreviewLayerForAPsdOnlyAndTheSpriteShowsIt()
         Dim visible As New List(Of Boolean)
         Using dialogs As New Dialogs(
             Sub(window)
                 Dim dialog As SpriteForm = window
                 visible.Add(dialog.enablePreviewLayer.Visible)
-                dialog.btnCancel.PerformClick()
+                If Not dialog.enablePreviewLayer.Visible Then
+                    dialog.btnCancel.PerformClick()
+                    Return
+                End If
+                dialog.TreeView.SelectedNode = dialog.TreeView.Nodes.Find(walkFormat, True).Single()
+                dialog.enablePreviewLayer.Checked = True
+                dialog.btnOk.PerformClick()
             End Sub)
-            drop(form, layeredPsd(), New Point(50, 50))
             drop(form, sheet("hero_png.png", 3, 4, 32), New Point(50, 50))
+            drop(form, layeredPsd(), New Point(50, 50))
         End Using
-        Assert.Equal({True, False}, visible)
+        Assert.Equal({False, True}, visible)
+        ' The sprite shows the merged preview, green, instead of the red layer.
+        Assert.Equal(Color.FromArgb(255, 0, 255, 0), form.layer.Controls.Cast(Of Sprite)().Single().output.GetPixel(2, 2))
     End Sub
 End Class

@@ -91,11 +91,17 @@ Public Class SpriteTests
         Dim output As String = Path.Combine(folder, "out")
         Directory.CreateDirectory(output)
         Dim messages As List(Of String)
+        Dim options As Boolean = False
         Using dialogs As New Dialogs(
             Sub(window)
                 Dim dialog As OutputAnimeForm = window
                 Assert.Equal(Common.OUTPUT_PATH, dialog.txtFolder.Text)
                 dialog.txtFolder.Text = output
+                If options Then
+                    dialog.chkDefaultSpeed.Checked = True
+                    dialog.numFramerate.Value = 7
+                    dialog.chkOptimization.Checked = True
+                End If
                 dialog.btnOK.PerformClick()
             End Sub)
             messages = dialogs.Messages
@@ -106,12 +112,19 @@ Public Class SpriteTests
                 ' As fast as the preview: (2 + 1) ticks of 50 ms.
                 Assert.Equal(15UI, gif(0).AnimationDelay)
             End Using
+            options = True
+            menu(sprite, "itemOutputGIF").PerformClick()
+            Using gif As New MagickImageCollection(Path.Combine(output, "walk_out.gif"))
+                Assert.Equal(7UI, gif(0).AnimationDelay)
+                ' Optimised, the last step, which repeats the second, keeps only a pixel.
+                Assert.Equal(1UI, gif(3).Width)
+            End Using
             menu(sprite, "itemCombineOutput", "Horizonal").PerformClick()
             Assert.Equal(New Size(512, 128), New Bitmap(Path.Combine(output, "walk_out.png")).Size)
             menu(sprite, "itemCombineOutput", "Vertical").PerformClick()
             Assert.Equal(New Size(128, 512), New Bitmap(Path.Combine(output, "walk_out.png")).Size)
         End Using
-        Assert.Equal({"walk_out.gifを出力しました。", "walk_out.pngを出力しました。", "walk_out.pngを出力しました。"}, messages)
+        Assert.Equal({"walk_out.gifを出力しました。", "walk_out.gifを出力しました。", "walk_out.pngを出力しました。", "walk_out.pngを出力しました。"}, messages)
     End Sub
 
     <Fact>
@@ -136,13 +149,24 @@ Public Class SpriteTests
     End Sub
 
     <Fact>
-    Public Sub OutputDialogClosedWithoutOkWritesNothing()
+    Public Sub OutputThatIsCancelledOrFailsWritesNothing()
         Dim sprite As Sprite = walking("walk_none.png")
         Using dialogs As New Dialogs(Sub(window) window.Close())
             menu(sprite, "itemOutputGIF").PerformClick()
             Assert.Empty(dialogs.Messages)
         End Using
         Assert.False(IO.File.Exists(Path.Combine(Common.OUTPUT_PATH, "walk_none.gif")))
+
+        ' A folder that isn't there: the write fails, and says so.
+        Using dialogs As New Dialogs(
+            Sub(window)
+                Dim dialog As OutputAnimeForm = window
+                dialog.txtFolder.Text = Path.Combine(folder, "missing")
+                dialog.btnOK.PerformClick()
+            End Sub)
+            menu(sprite, "itemCombineOutput", "Vertical").PerformClick()
+            Assert.Equal("【ERROR!!】出力に失敗しました", dialogs.Messages.Single())
+        End Using
     End Sub
 
     <Fact>

@@ -118,10 +118,11 @@ Module TestSupport
     End Sub
 
     ''' <summary>
-    ''' Raises a control's event through its protected On... method, as its window's messages do.
+    ''' Raises a control's or a timer's event through its protected On... method, as its window's
+    ''' messages do.
     ''' </summary>
-    Public Sub raise(control As Control, method As String, args As EventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {args})
+    Public Sub raise(source As Object, method As String, args As EventArgs)
+        source.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(source, New Object() {args})
     End Sub
 End Module
 
