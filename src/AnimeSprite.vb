@@ -91,6 +91,10 @@ Public Class AnimeSprite
     Me.Frames.Clear()
     ' An empty Type falls back to "sprite", and that value is written back into the settings.
     If settings.Type.Equals("") Then settings.Type = "sprite"
+    ' Scale and Speed are taken from the settings only while they are still 0, so values set
+    ' earlier survive reinitialization.
+    If Me.Scale = 0 Then Me.Scale = settings.Scale
+    If Me.Speed = 0 Then Me.Speed = settings.Speed
     If settings.Type.Equals("window") Then
       ' Nine-slice split: each corner is a third of the source and the edge takes the rest. For
       ' example, 64 px gives CInt(21.33) = 21 px corners and a 22 px edge.
@@ -167,11 +171,6 @@ Public Class AnimeSprite
     If settings.Cell.height > 0 Then cellHeight = settings.Cell.height Else cellHeight = Me.FrameHeight
 
     Me.cell = New Point(cellWidth, cellHeight)
-
-    ' Scale and Speed are taken from the settings only while they are still 0, so values set
-    ' earlier survive reinitialization.
-    If Me.Scale = 0 Then Me.Scale = settings.Scale
-    If Me.Speed = 0 Then Me.Speed = settings.Speed
   End Sub
 
 

@@ -28,6 +28,28 @@ Public Class DropTests
     End Sub
 
     <Fact>
+    Public Sub WindowFormatThatARuleNamesIsAddedWithoutDialog()
+        Dim rules As String = Path.Combine(Directory.GetCurrentDirectory(), "autoformat.xml")
+        Dim shipped As String = IO.File.ReadAllText(rules)
+        Dim sprite As Sprite
+        Try
+            IO.File.WriteAllText(rules, shipped.Replace("<AutoFormat>",
+                "<AutoFormat><Format><FolderPath></FolderPath><Directory></Directory><Name>^box</Name><Extension></Extension><FormatFile>ウィンドウ.xml</FormatFile></Format>"))
+            Using dialogs As New Dialogs()
+                sprite = drop(form, sheet("box.png", 3, 3, 10), New Point(150, 120))
+                Assert.Empty(dialogs.Opened)
+            End Using
+        Finally
+            IO.File.WriteAllText(rules, shipped)
+        End Try
+
+        Assert.Equal(New Size(160, 96), sprite.Size)
+        Dim scales As ToolStripMenuItem = sprite.ContextMenuStrip.Items("表示倍率")
+        Dim actualSize As ToolStripMenuItem = scales.DropDownItems("等倍")
+        Assert.True(actualSize.Checked)
+    End Sub
+
+    <Fact>
     Public Sub FirstAutoformatRuleThatMatchesNameExtensionAndFoldersWins()
         Dim rules As String = Path.Combine(folder, "rules")
         Directory.CreateDirectory(Path.Combine(rules, "sub"))
