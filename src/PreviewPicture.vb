@@ -96,7 +96,10 @@ Class MapSprite
 
         g2.Dispose()
         g.Dispose()
+        bmp.Dispose()
 
+        ' The frame shown before is let go, unless a drag still shows it as the Image.
+        If output IsNot Me.Image Then output.Dispose()
         output = bmp2
     End Sub
 
@@ -173,6 +176,8 @@ Class CharaSprite
 
         g2.Dispose()
         g.Dispose()
+        bmp.Dispose()
+        If output IsNot Me.Image Then output.Dispose()
         output = bmp2
     End Sub
 
@@ -268,11 +273,16 @@ Class CharaSprite
 
         '非アクティブキャラの中心キャラを上書きする
         Dim startCenterPattern4WalkY As Integer
+        ' The diagonal block starts where the walk loop above takes it from.
         If 4 > currentDirection Then  '上下左右なら
             startCenterPattern4WalkY = srcStart4WalkX
 
-        Else
+        ElseIf sprite.intTaiki = 0 Then
             startCenterPattern4WalkY = srcStart4WalkX + comaWidth * intMaxPattern
+        ElseIf sprite.intTaiki = 1 Then
+            startCenterPattern4WalkY = srcStart4WalkX + comaWidth * (intMaxPattern + 1)
+        Else
+            startCenterPattern4WalkY = srcStart4WalkX + comaWidth * intMaxPattern * 2
         End If
 
         ' Floor picks the middle frame: column 1 of 3, or column 2 of 5.
@@ -334,15 +344,15 @@ Class CharaSprite
         Else
             intCurrentMaxPattern = 3
         End If
-        ' The step reverses at either end, so frames run back and forth, such as 0,1,2,1,0.
-        If intCurrentMaxPattern = intPattern Or intPattern = 0 Then
-            intPatternDiff *= -1
-        End If
-
         If sprite.intHow = 0 Then
             ' This brings a pattern left over from intMaxPattern 5, or one as low as
             ' -intMaxPattern, back into 0..intMaxPattern-1.
             intPattern = ((intPattern + intMaxPattern) Mod intMaxPattern)
+        End If
+        ' The step reverses where it would pass either end, so frames run back and forth, such as
+        ' 0,1,2,1,0.
+        If intPattern + intPatternDiff > intCurrentMaxPattern Or intPattern + intPatternDiff < 0 Then
+            intPatternDiff *= -1
         End If
         intPattern += intPatternDiff
 
@@ -380,6 +390,8 @@ Class CharaSprite
         ' For example, a width of 288 with intTaiki 0, 3 patterns and 8 directions gives
         ' 288/(3*2)=48.
         comaWidth = intWidth / ((sprite.intTaiki + intMaxPattern) * (intDirection / 4)) '方向も反映してるはず
+        ' The sheet holds four source rows, one per index Mod 4.
+        comaHeight = intHeight / 4
 
         If sprite.intHow = 0 Then
             If sprite.intTaiki = 0 Then
@@ -388,6 +400,7 @@ Class CharaSprite
             Else
                 width_notZoom = comaWidth * 6
             End If
+            height_notZoom = comaHeight * 3
         Else
             Dim Yonly As Integer = 1
             If 0 < sprite.intTaiki Then
@@ -398,9 +411,6 @@ Class CharaSprite
             width_notZoom = comaWidth * intMaxPattern
             height_notZoom = comaHeight * Yonly
         End If
-        ' The sheet holds four source rows, one per index Mod 4.
-        comaHeight = intHeight / 4
-        height_notZoom = comaHeight * 3
     End Sub
 
 End Class
