@@ -70,7 +70,21 @@ Public Class AnimeSprite
     End If
     Dim currentTrim = Me.Trim
     Dim bfore As Bitmap = image.ToBitmap()
+    ' The flattened layers are made for this bitmap alone; the preview layer is kept.
+    If image IsNot Me.previewLayer Then image.Dispose()
     getBitmap = bfore
+  End Function
+
+  ''' <summary>
+  ''' A copy to edit apart from this sprite: its own trim and frames, made again from the image
+  ''' already loaded.
+  ''' </summary>
+  Public Function copy() As AnimeSprite
+    copy = CType(Me.MemberwiseClone(), AnimeSprite)
+    copy.Trim = New TrimSetting With {.Top = Me.Trim.Top, .Left = Me.Trim.Left, .Right = Me.Trim.Right, .Bottom = Me.Trim.Bottom}
+    copy.Frames = New List(Of Frame)
+    copy.MagickImages = New List(Of MagickImage)
+    Call copy.generate(True)
   End Function
 
   Public Sub attendFormat(xmlformat As XmlFormat)
@@ -300,12 +314,12 @@ Public Class AnimeSprite
       ' An unset pattern becomes the frame count along the axis divided by steps, e.g. 144 / 48 /
       ' 1 = 3, and is written back to the XML part. A steps value of 0 makes CInt overflow.
       If xmlframepart.pattern <= 0 Then
-        xmlframepart.pattern = CInt((Me.SourceImage.Width / Me.FrameWidth) / xmlframepart.steps)
+        xmlframepart.pattern = CInt((Me.SourceImage.Width / Me.OriginalFrameWidth) / xmlframepart.steps)
       End If
       pitchX = xmlframepart.steps
     ElseIf xmlframepart.direction = "縦方向" Then
       If xmlframepart.pattern <= 0 Then
-        xmlframepart.pattern = CInt((Me.SourceImage.Height / Me.FrameHeight) / xmlframepart.steps)
+        xmlframepart.pattern = CInt((Me.SourceImage.Height / Me.OriginalFrameHeight) / xmlframepart.steps)
       End If
       pitchY = xmlframepart.steps
     End If
@@ -317,7 +331,7 @@ Public Class AnimeSprite
       If xmlframepart.direction = "横方向" Then
         ' The row count is the image height in frames divided by steps. Later rows restart at
         ' column 0, not at the part's x, and advance one row regardless of steps.
-        For py = 1 To CInt(Me.SourceImage.Height / Me.FrameHeight / xmlframepart.steps)
+        For py = 1 To CInt(Me.SourceImage.Height / Me.OriginalFrameHeight / xmlframepart.steps)
           For pat = 1 To xmlframepart.pattern
             If pat > 1 Then x = x + pitchX
             points.Add(New Point(x, y))
@@ -327,7 +341,7 @@ Public Class AnimeSprite
         Next
       ElseIf xmlframepart.direction = "縦方向" Then
         ' Same walk transposed: later columns restart at row 0.
-        For px = 1 To CInt(Me.SourceImage.Width / Me.FrameWidth / xmlframepart.steps)
+        For px = 1 To CInt(Me.SourceImage.Width / Me.OriginalFrameWidth / xmlframepart.steps)
           For pat = 1 To xmlframepart.pattern
             If pat > 1 Then y = y + pitchY
             points.Add(New Point(x, y))

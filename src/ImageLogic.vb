@@ -32,12 +32,12 @@ Module ImageLogic
 
     ''' <summary>
     ''' The image of step i: each frame draws the sprite at its FramePoints(i Mod count), placed at
-    ''' its cell (Location times cell) plus Move.
+    ''' its cell (Location times cell) plus Move. A frame with no points draws nothing.
     ''' </summary>
     Public Function MergeSprites(sprites As Bitmap(,), anime As AnimeSprite, i As Integer) As MagickImage
         Using merged As New Bitmap(anime.Width, anime.Height)
             Using g As Graphics = Graphics.FromImage(merged)
-                For Each frame As Frame In anime.Frames
+                For Each frame As Frame In anime.Frames.Where(Function(f) f.FramePoints.Count > 0)
                     Dim point As Point = frame.FramePoints(i Mod frame.FramePoints.Count)
                     Dim sprite As Bitmap = sprites(point.X, point.Y)
                     g.DrawImage(sprite, New Rectangle(frame.Location.X * anime.cell.X + frame.Move.X, frame.Location.Y * anime.cell.Y + frame.Move.Y, sprite.Width, sprite.Height))

@@ -66,11 +66,11 @@ Public Class Setting
     End Sub
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
-        ' Comparing 0 with the text converts it to a number. Empty or non-numeric text throws, so
-        ' every failure reaches the catch and the dialog stays open.
+        ' Each text is converted to the Integer it is stored as, so 0.3 counts as 0. Empty or
+        ' non-numeric text throws, so every failure reaches the catch and the dialog stays open.
         Try
             'データ妥当性チェック
-            If 0 >= txtH.Text Or 0 >= txtW.Text Or 0 >= txtCol.Text Or 0 >= txtSpeed.Text Or 0 >= txtZoom.Text Then
+            If 0 >= CInt(txtH.Text) Or 0 >= CInt(txtW.Text) Or 0 >= CInt(txtCol.Text) Or 0 >= CInt(txtSpeed.Text) Or 0 >= CInt(txtZoom.Text) Then
                 Throw New Exception
             End If
 

@@ -231,6 +231,8 @@ Imports System.IO
         ' is needed because Mod by zero throws.
         intCount = intCount Mod anime.MaxCount
 
+        ' The frame shown before is let go, unless a drag still shows it as the Image.
+        If output IsNot Me.Image Then output.Dispose()
         output = anime.MagickImages(intCount).ToBitmap()
 
         intCount += 1
@@ -438,39 +440,41 @@ Imports System.IO
         End If
 
         chartGifMagickCollection = getOutputMagickCollection(anime.MagickImages)
-        For Each currentMagick In chartGifMagickCollection
-            currentMagick.AnimationDelay = framerate
-            If Not ocptimization Then
-                ' Without optimization each frame is cleared to the transparent background.
-                ' Optimize expects Previous disposal instead.
-                currentMagick.GifDisposeMethod = GifDisposeMethod.Background
-            Else
-                currentMagick.GifDisposeMethod = GifDisposeMethod.Previous
-            End If
+        Using chartGifMagickCollection
+            For Each currentMagick In chartGifMagickCollection
+                currentMagick.AnimationDelay = framerate
+                If Not ocptimization Then
+                    ' Without optimization each frame is cleared to the transparent background.
+                    ' Optimize expects Previous disposal instead.
+                    currentMagick.GifDisposeMethod = GifDisposeMethod.Background
+                Else
+                    currentMagick.GifDisposeMethod = GifDisposeMethod.Previous
+                End If
 
-        Next
-        If ocptimization Then
-            chartGifMagickCollection.Optimize()
-        End If
-        Dim outputpath As String = Path.Combine(saveTo, anime.Filename & ".gif")
-        chartGifMagickCollection.Write(outputpath)
+            Next
+            If ocptimization Then
+                chartGifMagickCollection.Optimize()
+            End If
+            Dim outputpath As String = Path.Combine(saveTo, anime.Filename & ".gif")
+            chartGifMagickCollection.Write(outputpath)
+        End Using
     End Sub
 
     Public Sub OutputPNG(ByVal saveTo As String, ByVal mode As Integer)
-        Dim chartGifMagickCollection As MagickImageCollection
-
         Dim outputpath As String = Path.Combine(saveTo, anime.Filename & ".png")
 
         ' Mode 0 is horizontal and 1 is vertical, matching cmbCombine's index. Any other value
         ' writes nothing.
         If mode = 0 Then
             '横並び
-            chartGifMagickCollection = getOutputMagickCollection(anime.MagickImages)
-            chartGifMagickCollection.AppendHorizontally().Write(outputpath)
+            Using chartGifMagickCollection As MagickImageCollection = getOutputMagickCollection(anime.MagickImages), joined = chartGifMagickCollection.AppendHorizontally()
+                joined.Write(outputpath)
+            End Using
         ElseIf mode = 1 Then
             '縦並び
-            chartGifMagickCollection = getOutputMagickCollection(anime.MagickImages)
-            chartGifMagickCollection.AppendVertically().Write(outputpath)
+            Using chartGifMagickCollection As MagickImageCollection = getOutputMagickCollection(anime.MagickImages), joined = chartGifMagickCollection.AppendVertically()
+                joined.Write(outputpath)
+            End Using
         End If
 
     End Sub
@@ -479,7 +483,10 @@ Imports System.IO
 
         Dim outputpath As String = Path.Combine(saveTo, anime.Filename & ".png")
 
-        Dim bitmaps(,) As System.Drawing.Bitmap = ImageLogic.getSprites(anime.SourceImage.ToMagickImage, anime.OriginalFrameWidth, anime.OriginalFrameHeight, anime.Trim)
+        Dim bitmaps(,) As System.Drawing.Bitmap
+        Using sheet As MagickImage = anime.SourceImage.ToMagickImage
+            bitmaps = ImageLogic.getSprites(sheet, anime.OriginalFrameWidth, anime.OriginalFrameHeight, anime.Trim)
+        End Using
         ' The sheet is SplitX by SplitY cells, e.g. a 4x2 split of 32x32 frames gives 128x64.
         Dim bitmapall As New Bitmap(anime.FrameWidth * anime.Format.Settings.SplitX, anime.FrameHeight * anime.Format.Settings.SplitY)
         Dim g As Graphics = Graphics.FromImage(bitmapall)
@@ -491,9 +498,13 @@ Imports System.IO
             Next
         Next
         g.Dispose()
-        Dim allBitmap As MagickImage = bitmapall.ToMagickImage
-        bitmapall.Dispose()
-        allBitmap.Write(outputpath)
+        For Each cut As Bitmap In bitmaps
+            cut.Dispose()
+        Next
+        Using allBitmap As MagickImage = bitmapall.ToMagickImage
+            bitmapall.Dispose()
+            allBitmap.Write(outputpath)
+        End Using
 
     End Sub
 

@@ -65,7 +65,9 @@ Public Class SpriteForm
 
             form.sprite = New AnimeSprite(anime.Filepath)
         Else
-            form.sprite = anime
+            ' The dialog edits a copy, so that Cancel leaves the caller's sprite as it was.
+            form.sprite = anime.copy()
+            form.argAnime = form.sprite
             form.scaleBar.Value = anime.Scale
             form.speedBar.Value = anime.Speed
             If form.sprite.disableTrims = 1 Then
@@ -215,7 +217,8 @@ Public Class SpriteForm
         enablePreviewLayer.Enabled = True
         'Trimの値を反映
         If Not isInitializing Then
-            sprite.Trim = argAnime.Trim
+            ' A window's trim is an empty one of its own, so a sprite format keeps the trim it sets.
+            If argAnime.disableTrims = 0 Then sprite.Trim = argAnime.Trim
             sprite.Scale = argAnime.Scale
             sprite.Speed = argAnime.Speed
         End If
@@ -244,9 +247,12 @@ Public Class SpriteForm
         changeScale(sprite.Scale)
         ' Works on a clone so the source frame keeps its size. Example: a 32x48 frame at scale 3
         ' shows as 96x144.
-        Dim m_Base = CType(sprite.MagickImages(0).Clone, ImageMagick.MagickImage)
-        m_Base.Scale((sprite.MagickImages(0).Width) * CUInt(sprite.Scale), (sprite.MagickImages(0).Height) * CUInt(sprite.Scale))
-        picPreview.Image = m_Base.ToBitmap()
+        Dim shown As Image = picPreview.Image
+        Using m_Base = CType(sprite.MagickImages(0).Clone, ImageMagick.MagickImage)
+            m_Base.Scale((sprite.MagickImages(0).Width) * CUInt(sprite.Scale), (sprite.MagickImages(0).Height) * CUInt(sprite.Scale))
+            picPreview.Image = m_Base.ToBitmap()
+        End Using
+        If shown IsNot Nothing Then shown.Dispose()
         picPreview.Location = getCenter(picPreview.Image, previewPanel)
         previewTimer.Enabled = True
         btnOk.Enabled = True
@@ -342,9 +348,13 @@ Public Class SpriteForm
                 Count = 0
             End If
 
-            Dim m_Base = CType(sprite.MagickImages(Count).Clone, ImageMagick.MagickImage)
-            m_Base.Scale((sprite.MagickImages(Count).Width) * CUInt(sprite.Scale), (sprite.MagickImages(Count).Height) * CUInt(sprite.Scale))
-            picPreview.Image = m_Base.ToBitmap()
+            Dim shown As Image = picPreview.Image
+            Using m_Base = CType(sprite.MagickImages(Count).Clone, ImageMagick.MagickImage)
+                m_Base.Scale((sprite.MagickImages(Count).Width) * CUInt(sprite.Scale), (sprite.MagickImages(Count).Height) * CUInt(sprite.Scale))
+                picPreview.Image = m_Base.ToBitmap()
+            End Using
+            ' The frame shown before is let go; the whole sheet, shown first, belongs to the sprite.
+            If shown IsNot sprite.SourceImage Then shown.Dispose()
 
             picPreview.Location = getCenter(picPreview.Image, previewPanel)
             SpeedCount = Utilities.calcMaxSpeedCount(sprite.Speed)

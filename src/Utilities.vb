@@ -23,14 +23,14 @@ Friend Module Utilities
 
     ''' <summary>
     ''' LCM of the distinct FramePoints counts, the frame count at which all loops line up again.
-    ''' Counts 4 and 6 give 12, and an empty list gives 1.
+    ''' Counts 4 and 6 give 12, and an empty list gives 1. A frame with no points has no loop.
     ''' </summary>
     Public Function getMaximunCount(ByRef frames As List(Of Frame)) As Integer
         Dim maximunCount As Integer = 1
         Dim countList As New List(Of Integer)
         For Each fr As Frame In frames
             Dim count As Integer = fr.FramePoints.Count
-            If Not countList.Contains(count) Then
+            If count > 0 And Not countList.Contains(count) Then
                 countList.Add(count)
                 maximunCount = flcm(maximunCount, count)
             End If

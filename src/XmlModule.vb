@@ -16,11 +16,11 @@ Module XmlModule
         Try
             Dim serializer As XmlSerializer
             serializer = New XmlSerializer(GetType(XmlFormat))
-            Dim sr As StreamReader = New StreamReader(filepath)
-            Dim obj As Object = serializer.Deserialize(sr)
-            Dim cfg As XmlFormat = New XmlFormat
-            sr.Close()
-            Return DirectCast(obj, XmlFormat)
+            Using sr As StreamReader = New StreamReader(filepath)
+                Dim obj As Object = serializer.Deserialize(sr)
+                Dim cfg As XmlFormat = New XmlFormat
+                Return DirectCast(obj, XmlFormat)
+            End Using
         Catch ex As InvalidOperationException
             Throw New SystemException("ERR_XMLSYNTAXERROR", ex.Message)
         End Try
@@ -33,11 +33,11 @@ Module XmlModule
         Try
             Dim serializer As XmlSerializer
             serializer = New XmlSerializer(GetType(XmlConfig))
-            Dim sr As StreamReader = New StreamReader(filepath)
-            Dim obj As Object = serializer.Deserialize(sr)
-            Dim cfg As XmlConfig = New XmlConfig
-            sr.Close()
-            Return DirectCast(obj, XmlConfig)
+            Using sr As StreamReader = New StreamReader(filepath)
+                Dim obj As Object = serializer.Deserialize(sr)
+                Dim cfg As XmlConfig = New XmlConfig
+                Return DirectCast(obj, XmlConfig)
+            End Using
         Catch ex As InvalidOperationException
             ' Unlike getFormat, this also writes the parser message to the console before
             ' rethrowing.
@@ -52,11 +52,11 @@ Module XmlModule
         Try
             Dim serializer As XmlSerializer
             serializer = New XmlSerializer(GetType(XmlFormatAssessment))
-            Dim sr As StreamReader = New StreamReader(filepath)
-            Dim obj As Object = serializer.Deserialize(sr)
-            Dim cfg As XmlFormatAssessment = New XmlFormatAssessment
-            sr.Close()
-            Return DirectCast(obj, XmlFormatAssessment)
+            Using sr As StreamReader = New StreamReader(filepath)
+                Dim obj As Object = serializer.Deserialize(sr)
+                Dim cfg As XmlFormatAssessment = New XmlFormatAssessment
+                Return DirectCast(obj, XmlFormatAssessment)
+            End Using
         Catch ex As InvalidOperationException
             Console.WriteLine(ex.Message)
             Throw New SystemException("ERR_XMLSYNTAXERROR", ex.Message)

@@ -73,6 +73,25 @@ Public Class FormatTests
         Assert.Equal(12, all.Count)
         Assert.Equal(New Point(1, 0), all(4))
         Assert.Equal(New Point(2, 3), all(11))
+
+        ' A trim counts nothing more: the sheet still holds four cells down and four rows.
+        Dim trimmed As New AnimeSprite(sheet("walk_parts_trim.png", 3, 4, 32))
+        trimmed.attendFormat(trimmedFormat())
+        Assert.Equal(4, trimmed.getAllPoints(part(1, 1, "縦方向", "一周", 0)).Count)
+        Assert.Equal(12, trimmed.getAllPoints(part(1, 1, "横方向", "すべて", 0)).Count)
+    End Sub
+
+    <Fact>
+    Public Sub FrameWithoutPartsDrawsNothingBesideTheOthers()
+        Dim anime As New AnimeSprite(sheet("no_parts.png", 3, 4, 32))
+        anime.attendFormat(format("no_parts.xml",
+            "<XmlFormat><Name>n</Name><Settings><Type>sprite</Type><SplitX>3</SplitX><SplitY>4</SplitY><SplitMethod>分割</SplitMethod></Settings><Frames>" &
+            "<Frame name=""a"" x=""1"" y=""1""><FrameParts><FramePart x=""1"" y=""1"" direction=""横方向"" method=""往復"" steps=""1"" pattern=""3"" /></FrameParts></Frame>" &
+            "<Frame name=""b"" x=""2"" y=""1""><FrameParts /></Frame></Frames></XmlFormat>"))
+
+        Assert.Equal(4, anime.MaxCount)
+        Assert.Equal(cellColor(2, 0), shown(anime, 2, 16, 16))
+        Assert.Equal(0, shown(anime, 2, 48, 16).A)
     End Sub
 
     <Fact>

@@ -48,6 +48,11 @@ Public Class SpriteTests
         menu(sprite, "動作速度", "速度1").PerformClick()
         changes(sprite, 2)
         Assert.Equal(0, changes(sprite, 20))
+
+        ' The frame shown before is let go once the next is drawn.
+        Dim shown As Bitmap = sprite.output
+        sprite.draw()
+        Assert.Throws(Of ArgumentException)(Function() shown.Width)
     End Sub
 
     <Fact>
@@ -83,6 +88,38 @@ Public Class SpriteTests
         Assert.Equal(walkFormat, selected)
         ' Now the window format: 160 x 96 at the sprite's scale 2.
         Assert.Equal(New Size(320, 192), sprite.Size)
+    End Sub
+
+    <Fact>
+    Public Sub CancelledSettingsLeaveTheSpriteAsItWas()
+        Dim trimAndCancel = Sub(window As Form)
+                                Dim dialog As SpriteForm = window
+                                dialog.scaleBar.Value = 3
+                                raise(dialog.scaleBar, "OnScroll", EventArgs.Empty)
+                                dialog.numTrimLeft.Value = 8
+                                dialog.numTrimRight.Value = 8
+                                dialog.btnTrim.PerformClick()
+                                dialog.btnCancel.PerformClick()
+                            End Sub
+        ' A sprite whose format is in the tree: the cancelled trim doesn't come back with a reload.
+        Dim sprite As Sprite = walking("walk_cancel.png")
+        Using New Dialogs(trimAndCancel)
+            raise(sprite, "OnDoubleClick", EventArgs.Empty)
+        End Using
+        IO.File.SetLastWriteTime(Path.Combine(folder, "walk_cancel.png"), DateTime.Now.AddMinutes(1))
+        sprite.countAndDraw()
+        Assert.Equal(New Size(128, 128), sprite.Size)
+
+        ' A format that the tree doesn't hold: the sprite's own frames stay as they were.
+        Dim anime As New AnimeSprite(sheet("outside_cancel.png", 3, 4, 32))
+        anime.attendFormat(trimmedFormat())
+        anime.Format.XMLfilepath = Path.Combine(folder, "trimmed.xml")
+        Dim outside As New Sprite(anime)
+        Using New Dialogs(trimAndCancel)
+            raise(outside, "OnDoubleClick", EventArgs.Empty)
+        End Using
+        outside.draw()
+        Assert.Equal(New Size(68, 68), outside.output.Size)
     End Sub
 
     <Fact>
