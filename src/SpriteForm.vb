@@ -96,6 +96,8 @@ Public Class SpriteForm
         form.picPreview.SizeMode = PictureBoxSizeMode.AutoSize
 
         form.picPreview.Location = form.getCenter(form.sprite.SourceImage, form.previewPanel)
+        ' Under Mono, AfterSelect has already shown the selected format's first frame; it is let go.
+        If form.picPreview.Image IsNot Nothing Then form.picPreview.Image.Dispose()
         form.picPreview.Image = form.sprite.SourceImage
         form.previewPanel.Controls.Add(form.picPreview)
 
