@@ -28,7 +28,7 @@ Public Class AutoFormat
             If (fm.FileName = "" Or Regex.IsMatch(System.IO.Path.GetFileNameWithoutExtension(filename), fm.FileName)) _
             And (fm.FileExtension = "" Or Regex.IsMatch(System.IO.Path.GetExtension(filename), fm.FileExtension)) _
             And (fm.Directory = "" Or Regex.IsMatch(dirinfo.FullName, fm.Directory)) _
-            And (fm.FullPath = "" Or Regex.IsMatch(System.IO.Path.GetDirectoryName(filename), fm.FullPath)) Then
+            And (fm.FullPath = "" Or Regex.IsMatch(filename, fm.FullPath)) Then
                 formatname = fm.FormatFileName
                 Exit For
 
