@@ -68,7 +68,6 @@ Public Class AnimeSprite
     Else
       image = Me.previewLayer
     End If
-    Dim currentTrim = Me.Trim
     Dim bfore As Bitmap = image.ToBitmap()
     ' The flattened layers are made for this bitmap alone; the preview layer is kept.
     If image IsNot Me.previewLayer Then image.Dispose()
@@ -200,12 +199,10 @@ Public Class AnimeSprite
   End Sub
 
   Private Sub generateWindow()
-    Dim image = Me.SourceImage.ToMagickImage
     Dim bfore As Bitmap = New Bitmap(Me.Width, Me.Height)
 
     Dim g As Graphics = Graphics.FromImage(bfore)
 
-    Dim rect_corner = New Rectangle(0, 0, Me.Window.CornerWidth, Me.Window.CornerHeight)
     ' Corners and the top and bottom strips are copied with nearest neighbour to keep hard pixel
     ' edges. The switch back before the bottom-left corner also covers the bottom strip.
     g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
@@ -293,7 +290,7 @@ Public Class AnimeSprite
     newFrame.Move = New Point(xmlframe.moveX, xmlframe.moveY)
     newFrame.FramePoints = New List(Of Point)
     For Each framePart In xmlframe.FrameParts
-      newFrame.FramePoints.AddRange(getAllPoints((framePart)))
+      newFrame.FramePoints.AddRange(getAllPoints(framePart))
     Next
     Return newFrame
   End Function

@@ -44,7 +44,6 @@ Imports System.IO
         ' この呼び出しの後で初期化を追加します。
         Dim scaleMenuItem As New ToolStripMenuItem("表示倍率", Nothing, Nothing, "表示倍率")
         Me.SpriteMenu.Items.Insert(0, scaleMenuItem)
-        Dim listItems As New List(Of String)
         For i = 1 To Common.SCALE_MAX
             Dim scalename As String
             If i = 1 Then
@@ -61,7 +60,6 @@ Imports System.IO
         Next
         Dim speedContextMenuItem As New ToolStripMenuItem("動作速度", Nothing, Nothing, "動作速度")
         Me.SpriteMenu.Items.Insert(1, speedContextMenuItem)
-        Dim listSpeedItems As New List(Of String)
         For i = 1 To Common.SPEED_MAX
             Dim itemHoges As New ToolStripMenuItem("速度" & i, Nothing,
              New EventHandler(AddressOf Speed_Click), "速度" & i)

@@ -207,7 +207,6 @@ Public Class SpriteForm
             result.attendFormat(fmt)
             ' sprite is replaced only after attendFormat succeeds, so a format that fails leaves
             ' the previous sprite showing.
-            sprite = Nothing
             sprite = result
         Catch ex2 As SystemException
             Exit Sub

@@ -18,7 +18,6 @@ Module XmlModule
             serializer = New XmlSerializer(GetType(XmlFormat))
             Using sr As StreamReader = New StreamReader(filepath)
                 Dim obj As Object = serializer.Deserialize(sr)
-                Dim cfg As XmlFormat = New XmlFormat
                 Return DirectCast(obj, XmlFormat)
             End Using
         Catch ex As InvalidOperationException
@@ -35,7 +34,6 @@ Module XmlModule
             serializer = New XmlSerializer(GetType(XmlConfig))
             Using sr As StreamReader = New StreamReader(filepath)
                 Dim obj As Object = serializer.Deserialize(sr)
-                Dim cfg As XmlConfig = New XmlConfig
                 Return DirectCast(obj, XmlConfig)
             End Using
         Catch ex As InvalidOperationException
@@ -54,7 +52,6 @@ Module XmlModule
             serializer = New XmlSerializer(GetType(XmlFormatAssessment))
             Using sr As StreamReader = New StreamReader(filepath)
                 Dim obj As Object = serializer.Deserialize(sr)
-                Dim cfg As XmlFormatAssessment = New XmlFormatAssessment
                 Return DirectCast(obj, XmlFormatAssessment)
             End Using
         Catch ex As InvalidOperationException
