@@ -105,9 +105,9 @@ Public Class Setting
     End Sub
 
     ''' <summary>
-    ''' Runs on Leave. An empty box is left empty here and is rejected by OK.
+    ''' An empty box is left empty here and is rejected by OK.
     ''' </summary>
-    Private Sub txtSpeed_TextChanged(sender As Object, e As EventArgs) Handles txtSpeed.Leave
+    Private Sub txtSpeed_Leave(sender As Object, e As EventArgs) Handles txtSpeed.Leave
         checkNum(txtSpeed, 1, 9999)
     End Sub
 
@@ -131,7 +131,7 @@ Public Class Setting
 
     End Sub
 
-    Private Sub txtZoom_TextChanged(sender As Object, e As EventArgs) Handles txtZoom.Leave
+    Private Sub txtZoom_Leave(sender As Object, e As EventArgs) Handles txtZoom.Leave
         checkNum(txtZoom, 1, 8)
     End Sub
 

@@ -51,22 +51,22 @@ Imports System.IO
             Else
                 scalename = i & "倍"
             End If
-            Dim itemHoges As New ToolStripMenuItem(scalename, Nothing,
+            Dim scaleItem As New ToolStripMenuItem(scalename, Nothing,
              New EventHandler(AddressOf Scale_Click), scalename)
             If i = anime.Scale Then
-                itemHoges.Checked = True
+                scaleItem.Checked = True
             End If
-            scaleMenuItem.DropDownItems.Add(itemHoges)
+            scaleMenuItem.DropDownItems.Add(scaleItem)
         Next
         Dim speedContextMenuItem As New ToolStripMenuItem("動作速度", Nothing, Nothing, "動作速度")
         Me.SpriteMenu.Items.Insert(1, speedContextMenuItem)
         For i = 1 To Common.SPEED_MAX
-            Dim itemHoges As New ToolStripMenuItem("速度" & i, Nothing,
+            Dim speedItem As New ToolStripMenuItem("速度" & i, Nothing,
              New EventHandler(AddressOf Speed_Click), "速度" & i)
             If i = anime.Speed Then
-                itemHoges.Checked = True
+                speedItem.Checked = True
             End If
-            speedContextMenuItem.DropDownItems.Add(itemHoges)
+            speedContextMenuItem.DropDownItems.Add(speedItem)
         Next
     End Sub
 
@@ -247,7 +247,7 @@ Imports System.IO
     End Function
 
 
-    Private Sub Form1_MouseDown(ByVal sender As Object,
+    Private Sub Sprite_MouseDown(ByVal sender As Object,
     ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
 
         'クリックされたときにドラッグの始点を記憶する
@@ -260,7 +260,7 @@ Imports System.IO
     End Sub
 
 
-    Private Sub Form1_MouseMove(ByVal sender As Object,
+    Private Sub Sprite_MouseMove(ByVal sender As Object,
         ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         'マウスのボタンが押されている時だけ処理を行う
         If (e.Button And MouseButtons.Left) <> MouseButtons.Left Then
@@ -285,10 +285,7 @@ Imports System.IO
 
     Private Sub Sprite_Hover(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MouseHover
     End Sub
-    ''' <summary>
-    ''' This runs on MouseUp despite its name.
-    ''' </summary>
-    Private Sub Form1_MouseLeave(ByVal sender As Object,
+    Private Sub Sprite_MouseUp(ByVal sender As Object,
         ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
 
         Form1.redraw()

@@ -308,7 +308,7 @@ Public Class SpriteForm
         SpeedCount = 0
     End Sub
 
-    Public Sub windowResizeBegin() Handles Me.Resize
+    Public Sub windowResize() Handles Me.Resize
         If picPreview IsNot Nothing Then
             picPreview.Location = getCenter(picPreview.Image, previewPanel)
         End If
